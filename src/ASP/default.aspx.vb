@@ -15,13 +15,6 @@ Namespace ASP
         Private Shared __initialized As Boolean
         Private Shared __fileDependencies As Object
 
-        Protected litHead As Literal
-        Protected Head1 As HtmlHead
-        Protected form1 As HtmlForm
-        Protected Image1 As Image
-        Protected APIButton1 As LinkButton
-        Protected APIButton2 As LinkButton
-
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/help/api/default.aspx"
             ' The list names both the markup file and its code file. FrameworkInitialize registers
