@@ -1,0 +1,41 @@
+Public Class PageTests
+    Implements IClassFixture(Of SiteFixture)
+
+    Private Const PagePath As String = "/help/api/default.aspx"
+    Private ReadOnly site As SiteFixture
+
+    Public Sub New(ByVal site As SiteFixture)
+        Me.site = site
+    End Sub
+
+    ''' <summary>Signs in through the sign-in page and returns the page it sends the client back to.</summary>
+    Private Function SignedInPage(ByVal client As HttpClient) As HttpResponseMessage
+        Dim form As New FormUrlEncodedContent({New KeyValuePair(Of String, String)("UserName", "tester")})
+        Dim signIn As HttpResponseMessage = client.PostAsync("/login.aspx?ReturnUrl=%2fhelp%2fapi%2fdefault.aspx", form).Result
+        Assert.Equal(HttpStatusCode.Found, signIn.StatusCode)
+        Assert.Equal(PagePath, signIn.Headers.Location.OriginalString)
+        Return client.GetAsync(signIn.Headers.Location).Result
+    End Function
+
+    <Fact>
+    Public Sub SignedOutRequestIsSentToSignIn()
+        Dim response As HttpResponseMessage = site.NewClient().GetAsync(PagePath).Result
+        Assert.Equal(HttpStatusCode.Found, response.StatusCode)
+        Assert.Equal("/login.aspx?ReturnUrl=%2fhelp%2fapi%2fdefault.aspx", response.Headers.Location.OriginalString)
+    End Sub
+
+    <Fact>
+    Public Sub SignedInUserGetsWholePageWithSiteStyling()
+        Dim response As HttpResponseMessage = SignedInPage(site.NewClient())
+        Assert.Equal(HttpStatusCode.OK, response.StatusCode)
+        Dim html As String = response.Content.ReadAsStringAsync().Result
+        Dim settings = XDocument.Load(Path.Combine(site.Root, "src", "web.config")).Descendants("appSettings").Elements("add")
+        Dim setting = Function(key As String) settings.First(Function(add) add.@key = key).@value
+        Dim styling As Integer = html.IndexOf("font-family: " & setting("FontFamily") & ";" & vbCrLf & "        font-size: " & setting("FontSize") & ";")
+        Assert.InRange(styling, html.IndexOf("</title>") + 1, html.IndexOf(".rdContent:hover") - 1)
+        Assert.Contains("The Passwordstate API is a HTTP Based Services interface", html)
+        Assert.Contains(">Standard API Documentation</a>", html)
+        Assert.Contains(">Windows Integrated API Documentation</a>", html)
+    End Sub
+
+End Class
