@@ -38,4 +38,17 @@ Public Class PageTests
         Assert.Contains(">Windows Integrated API Documentation</a>", html)
     End Sub
 
+    <Fact>
+    Public Sub DocumentationButtonsOpenNewTabsWithoutPostbackAndPageFilesAreServed()
+        Dim client As HttpClient = site.NewClient()
+        Dim html As String = SignedInPage(client).Content.ReadAsStringAsync().Result
+        Assert.Matches("<a id=""APIButton1""[^>]* onclick=""OpenStandardAPIDocumentation\(\); return false;""[^>]*>Standard API Documentation</a>", html)
+        Assert.Matches("<a id=""APIButton2""[^>]* onclick=""OpenWinAPIDocumentation\(\); return false;""[^>]*>Windows Integrated API Documentation</a>", html)
+        Assert.Matches("function OpenStandardAPIDocumentation\(\) {\s*var win = window.open\('/api/', '_blank'\);", html)
+        Assert.Matches("function OpenWinAPIDocumentation\(\) {\s*var win = window.open\('/winapi/', '_blank'\);", html)
+        For Each file As String In {"/App_Themes/stylesheet-8000.css", "/App_JScript/jquery-1.12.4.min.js", "/App_JScript/cs_library-8680.min.js", "/images/black-hosts-16.png"}
+            Assert.Equal(HttpStatusCode.OK, client.GetAsync(file).Result.StatusCode)
+        Next
+    End Sub
+
 End Class
