@@ -2,6 +2,7 @@ Public Class PageTests
     Implements IClassFixture(Of SiteFixture)
 
     Private Const PagePath As String = "/help/api/default.aspx"
+    Private Const SignInPath As String = "/login.aspx?ReturnUrl=%2fhelp%2fapi%2fdefault.aspx"
     Private ReadOnly site As SiteFixture
 
     Public Sub New(ByVal site As SiteFixture)
@@ -11,7 +12,7 @@ Public Class PageTests
     ''' <summary>Signs in through the sign-in page and returns the page it sends the client back to.</summary>
     Private Function SignedInPage(ByVal client As HttpClient) As HttpResponseMessage
         Dim form As New FormUrlEncodedContent({New KeyValuePair(Of String, String)("UserName", "tester")})
-        Dim signIn As HttpResponseMessage = client.PostAsync("/login.aspx?ReturnUrl=%2fhelp%2fapi%2fdefault.aspx", form).Result
+        Dim signIn As HttpResponseMessage = client.PostAsync(SignInPath, form).Result
         Assert.Equal(HttpStatusCode.Found, signIn.StatusCode)
         Assert.Equal(PagePath, signIn.Headers.Location.OriginalString)
         Return client.GetAsync(signIn.Headers.Location).Result
@@ -21,7 +22,7 @@ Public Class PageTests
     Public Sub SignedOutRequestIsSentToSignIn()
         Dim response As HttpResponseMessage = site.NewClient().GetAsync(PagePath).Result
         Assert.Equal(HttpStatusCode.Found, response.StatusCode)
-        Assert.Equal("/login.aspx?ReturnUrl=%2fhelp%2fapi%2fdefault.aspx", response.Headers.Location.OriginalString)
+        Assert.Equal(SignInPath, response.Headers.Location.OriginalString)
     End Sub
 
     <Fact>
