@@ -45,8 +45,7 @@ Namespace ASP
         Private Function __BuildControl__control2() As LiteralControl
             ' Literal text is written to the output unchanged, so the two blank lines come before
             ' the doctype.
-            Dim literal As New LiteralControl(vbCrLf & vbCrLf & "<!DOCTYPE html>" & vbCrLf & vbCrLf & "<html xmlns=""http://www.w3.org/1999/xhtml"">" & vbCrLf)
-            Return literal
+            Return New LiteralControl(vbCrLf & vbCrLf & "<!DOCTYPE html>" & vbCrLf & vbCrLf & "<html xmlns=""http://www.w3.org/1999/xhtml"">" & vbCrLf)
         End Function
 
         Private Function __BuildControl__control3() As HtmlLink
@@ -62,16 +61,14 @@ Namespace ASP
             ' Unlike the stylesheet, these src paths are written as they stand. They resolve
             ' against the site root, not the application root. The browser runs the tags in this
             ' order, so jQuery runs before cs_library.
-            Dim literal As New LiteralControl(vbCrLf & "<script type=""text/javascript"" src=""/App_JScript/jquery-1.12.4.min.js""></script>" & vbCrLf & "<script type=""text/javascript"" src=""/App_JScript/cs_library-8680.min.js""></script>" & vbCrLf)
-            Return literal
+            Return New LiteralControl(vbCrLf & "<script type=""text/javascript"" src=""/App_JScript/jquery-1.12.4.min.js""></script>" & vbCrLf & "<script type=""text/javascript"" src=""/App_JScript/cs_library-8680.min.js""></script>" & vbCrLf)
         End Function
 
         ''' <summary>
         ''' Renders an empty title element unless Page.Title is set before rendering.
         ''' </summary>
         Private Function __BuildControl__control5() As HtmlTitle
-            Dim title As New HtmlTitle()
-            Return title
+            Return New HtmlTitle()
         End Function
 
         ''' <summary>
@@ -90,7 +87,7 @@ Namespace ASP
         ''' stylesheet rule for those classes.
         ''' </summary>
         Private Function __BuildControl__control6() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf &
+            Return New LiteralControl(vbCrLf &
                 "<style type=""text/css"">" & vbCrLf &
                 "    .rdContent:hover" & vbCrLf &
                 "    {" & vbCrLf &
@@ -178,7 +175,6 @@ Namespace ASP
                 "    }" & vbCrLf &
                 "</style>" & vbCrLf &
                 "      ")
-            Return literal
         End Function
 
         ''' <summary>
@@ -186,7 +182,7 @@ Namespace ASP
         ''' tab or window.
         ''' </summary>
         Private Function __BuildControl__control7() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf &
+            Return New LiteralControl(vbCrLf &
                 "<script type=""text/javascript"">" & vbCrLf &
                 "       " & vbCrLf &
                 "    function OpenStandardAPIDocumentation() {" & vbCrLf &
@@ -201,7 +197,6 @@ Namespace ASP
                 vbCrLf &
                 vbTab & "</script>" & vbCrLf &
                 vbTab)
-            Return literal
         End Function
 
         Private Function __BuildControlRadCodeBlock2() As RadCodeBlock
@@ -244,13 +239,11 @@ Namespace ASP
         End Function
 
         Private Function __BuildControl__control8() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "<body>" & vbCrLf & "    ")
-            Return literal
+            Return New LiteralControl(vbCrLf & "<body>" & vbCrLf & "    ")
         End Function
 
         Private Function __BuildControl__control9() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "        ")
-            Return literal
+            Return New LiteralControl(vbCrLf & "        ")
         End Function
 
         ''' <summary>
@@ -265,8 +258,7 @@ Namespace ASP
         End Function
 
         Private Function __BuildControl__control10() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "        ")
-            Return literal
+            Return New LiteralControl(vbCrLf & "        ")
         End Function
 
         Private Function __BuildControlRadScriptManager1() As RadScriptManager
@@ -280,8 +272,7 @@ Namespace ASP
         End Function
 
         Private Function __BuildControl__control11() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "    ")
-            Return literal
+            Return New LiteralControl(vbCrLf & "    ")
         End Function
 
         Private Function __BuildControlRadAjaxManager1() As RadAjaxManager
@@ -300,19 +291,17 @@ Namespace ASP
         Private Function __BuildControl__control12() As LiteralControl
             ' Opens outerPageContainer. The div closes in the literal added after MainPanel, so it
             ' sits outside the ajax panel.
-            Dim literal As New LiteralControl(vbCrLf & "       <div id=""outerPageContainer"" class=""outerPageContainer"">" & vbCrLf & "        ")
-            Return literal
+            Return New LiteralControl(vbCrLf & "       <div id=""outerPageContainer"" class=""outerPageContainer"">" & vbCrLf & "        ")
         End Function
 
         Private Function __BuildControl__control13() As LiteralControl
             ' Opens three divs: innerPageContainer, paddingContainer and title. The title div
             ' closes at the start of the intro text. The other two close in the panel's closing
             ' literal.
-            Dim literal As New LiteralControl(vbCrLf &
+            Return New LiteralControl(vbCrLf &
                 "        <div id=""innerPageContainer"" class=""innerPageContainer"" style=""overflow: visible;"">" & vbCrLf &
                 "            <div id=""paddingContainer"" class=""paddingContainer"">" & vbCrLf &
                 "    <div class=""title"">")
-            Return literal
         End Function
 
         Private Function __BuildControlImage1() As Image
@@ -329,7 +318,7 @@ Namespace ASP
             ' Closes the title div and opens the padding-bottom div. That div also closes in the
             ' panel's closing literal, so the panel's markup opens and closes four divs in
             ' balance.
-            Dim literal As New LiteralControl("&nbsp;Passwordstate API</div> " & vbCrLf &
+            Return New LiteralControl("&nbsp;Passwordstate API</div> " & vbCrLf &
                 "    <div class=""line"" style=""width: 255px;""></div>   " & vbCrLf &
                 "        <div style=""padding-bottom: 50px;"">" & vbCrLf &
                 "            The Passwordstate API is a HTTP Based Services interface, providing programmatic access to much of the data in the system. It provides predictable URLs for accessing resources, and uses built-in HTTP features to receive commands and return responses. This makes it easy to communicate with from a wide variety of environments, from command-line utilities to gadgets to the browser URL bar itself. " & vbCrLf &
@@ -345,12 +334,10 @@ Namespace ASP
                 vbCrLf &
                 "<br />" & vbCrLf &
                 "            ")
-            Return literal
         End Function
 
         Private Function __BuildControl__control15() As LiteralControl
-            Dim literal As New LiteralControl("Standard API Documentation")
-            Return literal
+            Return New LiteralControl("Standard API Documentation")
         End Function
 
         ''' <summary>
@@ -377,13 +364,11 @@ Namespace ASP
         End Function
 
         Private Function __BuildControl__control16() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "            ")
-            Return literal
+            Return New LiteralControl(vbCrLf & "            ")
         End Function
 
         Private Function __BuildControl__control17() As LiteralControl
-            Dim literal As New LiteralControl("Windows Integrated API Documentation")
-            Return literal
+            Return New LiteralControl("Windows Integrated API Documentation")
         End Function
 
         Private Function __BuildControlAPIButton2() As LinkButton
@@ -405,7 +390,7 @@ Namespace ASP
         End Function
 
         Private Function __BuildControl__control18() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf &
+            Return New LiteralControl(vbCrLf &
                 "            " & vbCrLf &
                 "            <br /><br /><br />" & vbCrLf &
                 "        </div>" & vbCrLf &
@@ -413,7 +398,6 @@ Namespace ASP
                 "        </div>" & vbCrLf &
                 "            </div>" & vbCrLf &
                 "        ")
-            Return literal
         End Function
 
         ''' <summary>
@@ -451,8 +435,7 @@ Namespace ASP
         End Function
 
         Private Function __BuildControl__control19() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "        </div>" & vbCrLf & "    ")
-            Return literal
+            Return New LiteralControl(vbCrLf & "        </div>" & vbCrLf & "    ")
         End Function
 
         ''' <summary>
@@ -495,8 +478,7 @@ Namespace ASP
         End Function
 
         Private Function __BuildControl__control20() As LiteralControl
-            Dim literal As New LiteralControl(vbCrLf & "</body>" & vbCrLf & "</html>" & vbCrLf)
-            Return literal
+            Return New LiteralControl(vbCrLf & "</body>" & vbCrLf & "</html>" & vbCrLf)
         End Function
 
         Private Sub __BuildControlTree(ByVal __ctrl As help_api_default_aspx)
