@@ -353,9 +353,7 @@ Namespace ASP
             button.CausesValidation = False
             Dim buttonText As LiteralControl
             Dim parser As IParserAccessor
-            ' A height of 22 pixels, the same as the second button.
-            Dim buttonHeight As New Unit(22.0R, UnitType.Pixel)
-            button.Height = buttonHeight
+            button.Height = Unit.Pixel(22)
             button.OnClientClick = "OpenStandardAPIDocumentation(); return false;"
             buttonText = __BuildControl__control15()
             parser = button
@@ -380,8 +378,7 @@ Namespace ASP
             button.CausesValidation = False
             Dim buttonText As LiteralControl
             Dim parser As IParserAccessor
-            Dim buttonHeight As New Unit(22.0R, UnitType.Pixel)
-            button.Height = buttonHeight
+            button.Height = Unit.Pixel(22)
             button.OnClientClick = "OpenWinAPIDocumentation(); return false;"
             buttonText = __BuildControl__control17()
             parser = button
